@@ -83,7 +83,10 @@ Partial Public Class Form5
         Dim builder As New OracleCommandBuilder(da)
 
         Try
-            da.Update(ds, "EMP")
+            ' Before a department is chosen there is no EMP table and nothing to write back.
+            If ds.Tables.Contains("EMP") Then
+                da.Update(ds, "EMP")
+            End If
 
         Catch ore As OracleException
             Dim i As Integer

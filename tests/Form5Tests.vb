@@ -60,6 +60,7 @@ Public Class Form5Tests
     <Fact>
     Public Sub ApplyWritesEditsDeletionsAndAdditions()
         form.Show()
+        Control("Button1").PerformClick()
         Dim emp = Choose(2)
         emp.Rows(0)("sal") = 1700
         emp.Rows(1).Delete()
